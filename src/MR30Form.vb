@@ -67,7 +67,7 @@ Public Class MR30Form
         PNRangeFlag = False
         UserSFPos = 0
         UserRFPos = 0
-        Channel = 1
+        Channel = &H11
         SortFPos = 0
         PosV = 0
         NatV = 0
@@ -335,8 +335,8 @@ Skip_One:
                     SortLabel.Text = ""
 
                 Case &HF3
-                    ' The display keeps Dig - 2 decimals, so the 123.45 example shows as 123.
-                    Data = Math.Round(SumData, Dig - 2)
+                    ' The display keeps the Dig decimals the meter sent, so the example shows as 123.45.
+                    Data = Math.Round(SumData, Dig)
                     ResistorValue.Text = Str(Data)
                     Unit = ReadData(5)
                     SortLabel.Text = ""
@@ -344,7 +344,7 @@ Skip_One:
                     ResistanceDisplay()
 
                 Case &HF4
-                    Data = Math.Round(SumData, Dig - 2)
+                    Data = Math.Round(SumData, Dig)
                     ResistorValue.Text = Str(Data)
                     Unit = ReadData(5)
                     SortLabel.Text = "PASS"
@@ -353,7 +353,7 @@ Skip_One:
                     ResistanceDisplay()
 
                 Case &HF5
-                    Data = Math.Round(SumData, Dig - 2)
+                    Data = Math.Round(SumData, Dig)
                     ResistorValue.Text = Str(Data)
                     Unit = ReadData(5)
                     SortLabel.Text = "FAIL"
@@ -362,7 +362,7 @@ Skip_One:
                     ResistanceDisplay()
 
                 Case &HF6
-                    Data = Math.Round(SumData, Dig - 2)
+                    Data = Math.Round(SumData, Dig)
                     ' For temperature, byte 5 packs sign and unit. &H2x is a negative reading and
                     ' &H1x a positive one. &H11 or &H21 selects ℃, and any other value ℉.
                     If ReadData(5) > 31 Then

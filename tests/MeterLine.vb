@@ -58,11 +58,11 @@ Public Class MeterLine
         Return Seen
     End Function
 
-    ''' <summary>Pumps the panel's messages until the condition holds or five seconds pass.</summary>
-    Public Shared Function Until(ByVal Condition As Func(Of Boolean)) As Boolean
+    ''' <summary>Pumps the panel's messages until the condition holds or the seconds pass.</summary>
+    Public Shared Function Until(ByVal Condition As Func(Of Boolean), Optional ByVal Seconds As Integer = 5) As Boolean
         Dim Started As Date = Now
         Do Until Condition()
-            If Now - Started > TimeSpan.FromSeconds(5) Then Return False
+            If Now - Started > TimeSpan.FromSeconds(Seconds) Then Return False
             Application.DoEvents()
             Threading.Thread.Sleep(10)
         Loop

@@ -56,4 +56,57 @@ Public Class PanelTests
             Assert.Equal("Com Port Open", Panel.ComPortMenuItem.Text)
         End Using
     End Sub
+
+    <Fact>
+    Public Sub ReadingsShowValueUnitAndSortResult()
+        Using Panel = Line.OpenPanel()
+            Line.Send("88 F3 39 30 00 03 02 9E")
+            Assert.True(MeterLine.Until(Function() Panel.ResistorValue.Text = " 123.45"))
+            Assert.Equal(" Ω", Panel.UnitLabel.Text)
+            Assert.Equal("  AUTO ", Panel.ChannelLabel.Text)
+
+            Line.Send("88 F4 39 30 00 03 02 9D")
+            Assert.True(MeterLine.Until(Function() Panel.SortLabel.Text = "PASS"))
+            Assert.Equal(Color.Blue, Panel.SortLabel.ForeColor)
+            Line.Send("88 F5 39 30 00 03 02 9C")
+            Assert.True(MeterLine.Until(Function() Panel.SortLabel.Text = "FAIL"))
+            Assert.Equal(Color.Red, Panel.SortLabel.ForeColor)
+
+            Line.Send("88 F1 00 00 00 00 00 0E")
+            Assert.True(MeterLine.Until(Function() Panel.ResistorValue.Text = " O.L. "))
+            Line.Send("88 F3 39 30 00 03 02 9F")
+            Assert.False(MeterLine.Until(Function() Panel.ResistorValue.Text <> " O.L. ", 1))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TemperatureReadingsShowSignAndUnit()
+        Using Panel = Line.OpenPanel()
+            Line.Send("88 F6 FD 00 00 11 01 FA")
+            Assert.True(MeterLine.Until(Function() Panel.ResistorValue.Text = " 25.3"))
+            Assert.Equal("℃", Panel.UnitLabel.Text)
+
+            Line.Send("88 F6 FD 00 00 22 01 E9")
+            Assert.True(MeterLine.Until(Function() Panel.ResistorValue.Text = "- 25.3"))
+            Assert.Equal("℉", Panel.UnitLabel.Text)
+            Assert.False(Panel.SortRelValue.Visible Or Panel.PosValue.Visible Or Panel.NegValue.Visible)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub RangeKeyCyclesFromAutoThroughNineRanges()
+        Using Panel = Line.OpenPanel()
+            Panel.ChannelB.PerformClick()
+            Assert.Equal("86 41 10 01 00 00 00 AD", Line.Received())
+            Assert.Equal("~3  MΩ", Panel.ChannelLabel.Text)
+            For Range As Integer = 2 To 9
+                Panel.ChannelB.PerformClick()
+                Line.Received()
+            Next
+            Assert.Equal("~30 mΩ", Panel.ChannelLabel.Text)
+            Panel.ChannelB.PerformClick()
+            Assert.Equal("86 41 10 11 00 00 00 9D", Line.Received())
+            Assert.Equal("  AUTO ", Panel.ChannelLabel.Text)
+        End Using
+    End Sub
 End Class
