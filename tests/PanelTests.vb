@@ -109,4 +109,115 @@ Public Class PanelTests
             Assert.Equal("  AUTO ", Panel.ChannelLabel.Text)
         End Using
     End Sub
+
+    <Fact>
+    Public Sub MuteAndScanKeysToggle()
+        Using Panel = Line.OpenPanel()
+            Panel.MuteB.PerformClick()
+            Assert.Equal("86 41 20 10 00 00 00 8E", Line.Received())
+            Assert.True(Panel.MuteLabel.Visible)
+            Panel.MuteB.PerformClick()
+            Assert.Equal("86 41 20 20 00 00 00 7E", Line.Received())
+            Assert.False(Panel.MuteLabel.Visible)
+
+            Panel.ScanB.PerformClick()
+            Assert.Equal("86 41 40 10 00 00 00 6E", Line.Received())
+            Assert.True(Panel.ScanLabel.Visible)
+            Panel.ScanB.PerformClick()
+            Assert.Equal("86 41 40 20 00 00 00 5E", Line.Received())
+            Assert.False(Panel.ScanLabel.Visible)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TemperatureModeSendsItsUnitAndLeavingResendsTheRange()
+        Using Panel = Line.OpenPanel()
+            Panel.TemperatureB.PerformClick()
+            Assert.Equal("86 41 60 01 00 00 00 5D", Line.Received())
+            Assert.Equal("Temperature", Panel.ChannelLabel.Text)
+            Panel.TUnitB.PerformClick()
+            Assert.Equal("86 41 60 02 00 00 00 5C", Line.Received())
+            Assert.Equal("℉", Panel.UnitLabel.Text)
+
+            Panel.TemperatureB.PerformClick()
+            Assert.Equal("86 41 10 11 00 00 00 9D", Line.Received())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub DelayIsTypedWhileReadingsWaitAndSent()
+        Using Panel = Line.OpenPanel()
+            Panel.DelayB.PerformClick()
+            For Each Key In {Panel.SevenB, Panel.ZeroB, Panel.ZeroB, Panel.ZeroB, Panel.ZeroB}
+                Key.PerformClick()
+            Next
+            Line.Send("88 F3 39 30 00 03 02 9E")
+            Assert.False(MeterLine.Until(Function() Panel.ResistorValue.Text <> " 70000", 1))
+
+            Panel.EnterB.PerformClick()
+            Assert.Equal("86 41 30 70 11 01 00 0C", Line.Received())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SortReferenceIsTypedAndSentWithItsUnit()
+        Using Panel = Line.OpenPanel()
+            Dim TypeReference = Sub()
+                                    For Each Key In {Panel.OneB, Panel.TwoB, Panel.FloatB, Panel.ThreeB, Panel.FourB}
+                                        Key.PerformClick()
+                                    Next
+                                    Assert.Equal(" 12.34", Panel.SortRelValue.Text)
+                                End Sub
+            TypeReference()
+            Panel.EnterB.PerformClick()
+            Assert.Equal("86 42 D2 04 00 06 02 DF", Line.Received())
+
+            TypeReference()
+            Panel.UnitB.PerformClick()
+            Assert.Equal(" Ω", Panel.SUnitLabel.Text)
+            Panel.EnterB.PerformClick()
+            Assert.Equal("86 42 D2 04 00 03 02 E2", Line.Received())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SortLimitsAreSentInBothForms()
+        Using Panel = Line.OpenPanel()
+            Panel.SortB.PerformClick()
+            Assert.True(Panel.PosValue.Enabled And Panel.NegValue.Enabled)
+            Panel.PosValue.Text = "2.5"
+            Panel.NegValue.Text = "10.25"
+            Panel.EnterB.PerformClick()
+            Assert.Equal("86 43 19 00 01 04 12 8C", Line.Received())
+
+            Panel.RangeB.PerformClick()
+            Assert.Equal("±", Panel.NegLabel.Text)
+            Panel.NegValue.Text = "5"
+            Panel.EnterB.PerformClick()
+            Assert.Equal("86 43 00 00 05 00 40 77", Line.Received())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub RelSendsItsReferenceAndShowsTheDeviation()
+        Using Panel = Line.OpenPanel()
+            Panel.RelB.PerformClick()
+            Assert.Equal(" 1000", Panel.SortRelValue.Text)
+            Panel.EnterB.PerformClick()
+            Assert.Equal("86 44 E8 03 00 06 00 CA", Line.Received())
+
+            Line.Send("88 F3 B6 03 00 06 00 4D")
+            Assert.True(MeterLine.Until(Function() Panel.RelVLabel.Text = "△ - 5"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AboutShowsTheVersion()
+        Using Panel As New MR30Form
+            Panel.Show()
+            Dim Box As String = MeterLine.Boxes(Sub() Panel.About.PerformClick()).Single()
+            Assert.StartsWith("Milliohm Meter|Milli-Ohm Meter", Box)
+            Assert.Contains("Version: 1.2", Box)
+        End Using
+    End Sub
 End Class
