@@ -21,15 +21,14 @@ Public Class PanelTests
     Public Sub ClosingThePortListShowsThePickedPort()
         Using Panel As New MR30Form
             Panel.Show()
-            Dim Boxes = MeterLine.Boxes(Sub()
-                                            Panel.ComPortSelectToolStripMenuItem.ShowDropDown()
-                                            Panel.ComPortSelectToolStripMenuItem.HideDropDown()
-                                        End Sub)
-            Assert.Equal({"Milliohm Meter|Must Select A COM Port!"}, Boxes)
+            Dim ShowAndCloseList = Sub()
+                                       Panel.ComPortSelectToolStripMenuItem.ShowDropDown()
+                                       Panel.ComPortSelectToolStripMenuItem.HideDropDown()
+                                   End Sub
+            Assert.Equal({"Milliohm Meter|Must Select A COM Port!"}, MeterLine.Boxes(ShowAndCloseList))
 
             Panel.ComPortComboBox.SelectedItem = Line.PanelPort
-            Panel.ComPortSelectToolStripMenuItem.ShowDropDown()
-            Panel.ComPortSelectToolStripMenuItem.HideDropDown()
+            Assert.Empty(MeterLine.Boxes(ShowAndCloseList))
             Assert.Equal("Select " & Line.PanelPort, Panel.ComPortSelectToolStripMenuItem.Text)
         End Using
     End Sub
