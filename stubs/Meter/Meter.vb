@@ -1,30 +1,29 @@
 ''' <summary>
 ''' Stand-in for the milliohm meter. It holds the meter's end of the pseudo-terminal pair, prints
-''' each 8-byte frame the panel sends, and streams the reading typed on its input, one line
-''' "STATUS COUNT UNIT DECIMALS" (status and unit in hex), every 500 ms until the next line. It
-''' does not act on the panel's commands. End of input ends it.
+''' each 8-byte frame the panel sends, and sends each reading typed on its input once, one line
+''' "STATUS COUNT UNIT DECIMALS" (status and unit in hex). It does not act on the panel's
+''' commands. End of input ends it.
 ''' </summary>
 Module Meter
     Private ReadOnly Port As New IO.Ports.SerialPort
-    Private Reading As Byte()
     Private ReadOnly Received(7) As Byte
     Private ReceivedCount As Integer = 0
 
     Sub Main(ByVal Args As String())
         Port.PortName = Args(0)
         Port.Open()
-        Dim Streamer As New Threading.Timer(AddressOf Exchange, Nothing, 0, 500)
+        Dim Printer As New Threading.Timer(AddressOf PrintReceived, Nothing, 0, 100)
         Dim Line As String = Console.ReadLine()
         Do Until Line Is Nothing
             Dim Frame As Byte() = ReadingFrame(Line)
             If Frame Is Nothing Then
                 Console.WriteLine("Not a reading: type STATUS COUNT UNIT DECIMALS, e.g. F3 12345 3 2")
             Else
-                Reading = Frame
+                Port.Write(Frame, 0, Frame.Length)
             End If
             Line = Console.ReadLine()
         Loop
-        Streamer.Dispose()
+        Printer.Dispose()
     End Sub
 
     ''' <summary>Byte 7 of every frame: 255 - (sum of bytes 1..6 mod 256).</summary>
@@ -53,8 +52,8 @@ Module Meter
         Return Frame
     End Function
 
-    ''' <summary>Every 500 ms: prints the frames that arrived and sends the current reading.</summary>
-    Sub Exchange(ByVal State As Object)
+    ''' <summary>Prints the frames that arrived.</summary>
+    Sub PrintReceived(ByVal State As Object)
         Do While Port.BytesToRead > 0
             ReceivedCount += Port.Read(Received, ReceivedCount, 8 - ReceivedCount)
             If ReceivedCount = 8 Then
@@ -62,7 +61,5 @@ Module Meter
                 ReceivedCount = 0
             End If
         Loop
-        Dim Frame As Byte() = Reading
-        If Frame IsNot Nothing Then Port.Write(Frame, 0, Frame.Length)
     End Sub
 End Module
