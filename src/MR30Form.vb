@@ -129,8 +129,13 @@ Public Class MR30Form
             RS232.DataBits = 8
             RS232.StopBits = IO.Ports.StopBits.One
 
+            Try
+                RS232.Open()                                     '開啟通訊埠 
+            Catch ex As Exception
+                MsgBox("Can not Open Serial Communication Port " + ComPortComboBox.SelectedItem.ToString + "!", MsgBoxStyle.Critical, "Milliohm Meter")
+                Exit Sub
+            End Try
             MsgBox("Open Serial Communication Port " + ComPortComboBox.SelectedItem.ToString + "!", MsgBoxStyle.Information, "Milliohm Meter")
-            RS232.Open()                                     '開啟通訊埠 
             GetTimer.Interval = 250
             ' Polling starts only once the port is open, and closing the port stops it.
             GetTimer.Enabled = True
@@ -160,7 +165,7 @@ Public Class MR30Form
 
         Dim DataBlock(RS232.BytesToRead - 1) As Byte     '設定緩衝區Array的大小
         Dim ReadByteRet As Integer
-        ReadByteRet = RS232.Read(DataBlock, 0, RS232.BytesToRead)    '讀取接收緩衝區資料
+        ReadByteRet = RS232.Read(DataBlock, 0, DataBlock.Length)    '讀取接收緩衝區資料
         If ReadByteRet = 0 Then
             Exit Sub
         End If
@@ -193,7 +198,7 @@ Public Class MR30Form
             Next
             Sum = 255 - Sum
         End If
-        If Sum = ReadData(7) Then
+        If ReadIndex > 7 And Sum = ReadData(7) Then
             ' While a delay is being typed, valid frames are skipped so they do not overwrite the
             ' digits shown in ResistorValue.
             If DelayMode Then GoTo Skip_It
@@ -207,14 +212,16 @@ Skip_One:
 
     End Sub
     ''' <summary>
-    ''' Called on every resistance frame, so SortMode and the limit controls are set again on each
-    ''' reading. Which limit labels appear depends on PNRangeFlag.
+    ''' Called on every resistance frame, so SortMode (unless RelMode) and the limit controls are set
+    ''' again on each reading. Which limit labels appear depends on PNRangeFlag.
     ''' </summary>
     Sub ResistanceDisplay()
         DelayMode = False
-        SortMode = True
+        SortMode = Not RelMode
         ' Unit codes used throughout: &H9 MΩ, &H6 kΩ, &H3 Ω, &H1 mΩ.
-        If Unit = &H6 Then
+        If Unit = &H9 Then
+            UnitLabel.Text = "MΩ"
+        ElseIf Unit = &H6 Then
             UnitLabel.Text = "KΩ"
         ElseIf Unit = &H3 Then
             UnitLabel.Text = " Ω"
@@ -390,17 +397,22 @@ Skip_One:
             If RelMode Then
                 Dim TempData As Double
                 TempData = RelV
-                ' The side whose unit code is larger is multiplied by ten nDP + 1 times before the
-                ' two values are compared.
+                ' RelV holds the typed digits, and UserRFPos - 1 of them follow the point.
+                If UserRFPos > 0 Then TempData = TempData / 10 ^ (UserRFPos - 1)
+                ' The side whose unit code is larger is multiplied by ten nDP times before the two
+                ' values are compared. Codes 9, 6 and 3 (MΩ, kΩ, Ω) count powers of ten, and mΩ (1)
+                ' is three below Ω.
                 If ReadData(5) > RelUnit Then
 
                     nDP = ReadData(5) - RelUnit
-                    For i As Integer = 0 To nDP
+                    If RelUnit = &H1 Then nDP = nDP + 1
+                    For i As Integer = 1 To nDP
                         Data = Data * 10D
                     Next
                 ElseIf ReadData(5) < RelUnit Then
                     nDP = (RelUnit - ReadData(5))
-                    For i As Integer = 0 To nDP
+                    If ReadData(5) = &H1 Then nDP = nDP + 1
+                    For i As Integer = 1 To nDP
                         TempData = TempData * 10D
                     Next
                 End If
@@ -815,9 +827,10 @@ Skip_One:
                     Result = Result + &H40
                     SendData(6) = Result Mod 256
                 Else
-                    ' The positive limit takes a single byte in this form.
-                    SendData(2) = PosD
-                    SendData(3) = 0
+                    ' The positive limit goes out little-endian in bytes 2..3.
+                    SendData(2) = PosD Mod 256
+                    Result = PosD - SendData(2)
+                    SendData(3) = Result / 256
 
                     SendData(4) = NatD Mod 256
                     Result = NatD - SendData(4)
@@ -1594,14 +1607,15 @@ Skip_One:
 
 
                 PNRangeFlag = False
+                PosValue_TextChanged(PosValue, EventArgs.Empty)
                 PosValue.Enabled = True
                 NegValue.Enabled = True
             Else
                 NegLabel.Text = "±"
                 PosD = 0
-                ' &H40 marks the ± form of the limits. NegValue_TextChanged then puts the decimal
-                ' count in the low nibble.
-                SortFPos = &H40
+                ' &H40 marks the ± form of the limits. The low nibble keeps the negative limit's
+                ' decimal count, which NegValue_TextChanged replaces.
+                SortFPos = &H40 + SortFPos Mod 16
                 PosLabel.Visible = False
                 PosValue.Visible = False
                 ToLabel.Visible = False

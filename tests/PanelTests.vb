@@ -42,6 +42,15 @@ Public Class PanelTests
             Assert.False(Panel.RS232.IsOpen)
 
             Panel.ComPortComboBox.SelectedItem = Line.PanelPort
+            IO.File.Move(Line.PanelPort, Line.PanelPort & "-unplugged")
+            Try
+                Boxes = MeterLine.Boxes(Sub() Panel.ComPortMenuItem.PerformClick())
+            Finally
+                IO.File.Move(Line.PanelPort & "-unplugged", Line.PanelPort)
+            End Try
+            Assert.Equal({"Milliohm Meter|Can not Open Serial Communication Port " & Line.PanelPort & "!"}, Boxes)
+            Assert.Equal("Com Port Open", Panel.ComPortMenuItem.Text)
+
             MeterLine.Boxes(Sub() Panel.ComPortMenuItem.PerformClick())
             Assert.True(Panel.RS232.IsOpen)
             Assert.Equal({115200, IO.Ports.Parity.Odd, 8, IO.Ports.StopBits.One}, {Panel.RS232.BaudRate, Panel.RS232.Parity, Panel.RS232.DataBits, Panel.RS232.StopBits})
@@ -188,6 +197,10 @@ Public Class PanelTests
             Panel.NegValue.Text = "10.25"
             Panel.EnterB.PerformClick()
             Assert.Equal("86 43 19 00 01 04 12 8C", Line.Received())
+            Panel.SortB.PerformClick()
+            Panel.PosValue.Text = "300"
+            Panel.EnterB.PerformClick()
+            Assert.Equal("86 43 2C 01 01 04 02 88", Line.Received())
 
             Panel.RangeB.PerformClick()
             Assert.Equal("±", Panel.NegLabel.Text)
@@ -207,6 +220,20 @@ Public Class PanelTests
 
             Line.Send("88 F3 B6 03 00 06 00 4D")
             Assert.True(MeterLine.Until(Function() Panel.RelVLabel.Text = "△ - 5"))
+
+            ' A reading leaves rel on: the keys type a rel reference with a point, 12.5 kΩ.
+            For Each Key In {Panel.OneB, Panel.TwoB, Panel.FloatB, Panel.FiveB}
+                Key.PerformClick()
+            Next
+            Panel.EnterB.PerformClick()
+            Assert.Equal("86 44 7D 00 00 06 01 37", Line.Received())
+            Line.Send("88 F3 0A 00 00 06 00 FC")
+            Assert.True(MeterLine.Until(Function() Panel.RelVLabel.Text = "△ - 20"))
+            ' Readings in Ω and mΩ are scaled to the reference's kΩ.
+            Line.Send("88 F3 63 2E 00 03 00 78")
+            Assert.True(MeterLine.Until(Function() Panel.RelVLabel.Text = "△ - 5"))
+            Line.Send("88 F3 F0 CE D1 01 00 7C")
+            Assert.True(MeterLine.Until(Function() Panel.RelVLabel.Text = "△  10"))
         End Using
     End Sub
 
