@@ -732,7 +732,7 @@ Skip_One:
 
             RelVLabel.Visible = False
 
-            SortRelValue.Text = Str(StandV)
+            SortRelValue.Text = Str(If(UserSFPos > 0, StandV / 10 ^ (UserSFPos - 1), StandV))
             SortMode = True
             TempMode = False
             RelMode = False
@@ -754,7 +754,7 @@ Skip_One:
         NegLabel.Visible = False
         NegValue.Visible = False
         RelVLabel.Visible = True
-        SortRelValue.Text = Str(RelV)
+        SortRelValue.Text = Str(If(UserRFPos > 0, RelV / 10 ^ (UserRFPos - 1), RelV))
 
         SortMode = False
         TempMode = False

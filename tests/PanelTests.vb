@@ -185,6 +185,9 @@ Public Class PanelTests
             Assert.Equal(" Ω", Panel.SUnitLabel.Text)
             Panel.EnterB.PerformClick()
             Assert.Equal("86 42 D2 04 00 03 02 E2", Line.Received())
+            Panel.RelB.PerformClick()
+            Panel.SortB.PerformClick()
+            Assert.Equal(" 12.34", Panel.SortRelValue.Text)
         End Using
     End Sub
 
@@ -234,6 +237,9 @@ Public Class PanelTests
             Assert.True(MeterLine.Until(Function() Panel.RelVLabel.Text = "△ - 5"))
             Line.Send("88 F3 F0 CE D1 01 00 7C")
             Assert.True(MeterLine.Until(Function() Panel.RelVLabel.Text = "△  10"))
+            Panel.SortB.PerformClick()
+            Panel.RelB.PerformClick()
+            Assert.Equal(" 12.5", Panel.SortRelValue.Text)
         End Using
     End Sub
 
