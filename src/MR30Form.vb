@@ -15,11 +15,11 @@ Public Class MR30Form
     Dim MuteFlag As Byte
     Dim ScanFlag As Boolean
     Dim PosV As Double
-    Dim NatV As Double
+    Dim NegV As Double
     Dim StandV As Double
     Dim RelV As Double
     Dim PosD As UInt32
-    Dim NatD As UInt32
+    Dim NegD As UInt32
     Dim StandD As UInt32
     Dim RelD As UInt32
     Dim Unit As Byte
@@ -70,10 +70,10 @@ Public Class MR30Form
         Channel = &H11
         SortFPos = 0
         PosV = 0
-        NatV = 0
+        NegV = 0
         StandV = 0
         PosD = 0
-        NatD = 0
+        NegD = 0
         StandD = 0
         RelV = 1000
         DelayValue = 0
@@ -541,8 +541,8 @@ Skip_One:
         Dim FloatFlag As Boolean
         RangeChangeFlag = True
         NumberGroup.Enabled = False
-        NatV = Val(NegValue.Text)
-        Data = NatV
+        NegV = Val(NegValue.Text)
+        Data = NegV
         For i As Integer = 0 To 4
             Result = Math.Truncate(Data)
             FloatFlag = Not (Data <> Result)
@@ -553,7 +553,7 @@ Skip_One:
                 Data = Data * 10
             End If
         Next
-        NatD = Data
+        NegD = Data
         ' Replaces only the low nibble, keeping the positive-limit decimals and any &H40 marker.
         Result = SortFPos Mod 16
         SortFPos = SortFPos - Result
@@ -816,8 +816,8 @@ Skip_One:
                     SendData(3) = 0
 
                     ' The negative limit goes out little-endian in bytes 4..5.
-                    SendData(4) = NatD Mod 256
-                    Result = NatD - SendData(4)
+                    SendData(4) = NegD Mod 256
+                    Result = NegD - SendData(4)
                     SendData(5) = Result / 256
 
                     ' The ± form sends only the negative limit. Its decimal count sits in the low
@@ -832,8 +832,8 @@ Skip_One:
                     Result = PosD - SendData(2)
                     SendData(3) = Result / 256
 
-                    SendData(4) = NatD Mod 256
-                    Result = NatD - SendData(4)
+                    SendData(4) = NegD Mod 256
+                    Result = NegD - SendData(4)
                     SendData(5) = Result / 256
 
                     SendData(6) = SortFPos
