@@ -158,7 +158,6 @@ Public Class MR30Form
         Dim Count As Integer
         Dim Response As Byte
         Dim Sum As Integer
-        Dim Check As Byte
 
         ' Polled from a UI timer every 250 ms, so Decode can update controls directly.
         If RS232.BytesToRead <= 0 Then Exit Sub  '接收緩衝處大小 < 0, 離開副程式
@@ -174,16 +173,15 @@ Public Class MR30Form
         ' bytes already read are lost. At most 16 bytes are kept.
         For Each Response In DataBlock
             If ReadIndex > ReadData.GetUpperBound(0) Then Exit For
-            Check = CByte(Response.ToString)
             If ReadIndex = 0 Then
-                If Check = &H88 Then
-                    ReadData(ReadIndex) = Check
+                If Response = &H88 Then
+                    ReadData(ReadIndex) = Response
                     ReadIndex = ReadIndex + 1
                 Else
                     GoTo Skip_One
                 End If
             Else
-                ReadData(ReadIndex) = Check
+                ReadData(ReadIndex) = Response
                 ReadIndex = ReadIndex + 1
             End If
         Next
@@ -407,25 +405,25 @@ Skip_One:
                     nDP = ReadData(5) - RelUnit
                     If RelUnit = &H1 Then nDP = nDP + 1
                     For i As Integer = 1 To nDP
-                        Data = Data * 10D
+                        Data = Data * 10
                     Next
                 ElseIf ReadData(5) < RelUnit Then
                     nDP = (RelUnit - ReadData(5))
                     If ReadData(5) = &H1 Then nDP = nDP + 1
                     For i As Integer = 1 To nDP
-                        TempData = TempData * 10D
+                        TempData = TempData * 10
                     Next
                 End If
                 ' Deviation in percent of the reference: (reading - ref) * 100 / ref, rounded to
                 ' three decimals. Example: ref 1000 and reading 950 in the same unit show "△ - 5".
                 If Data < TempData Then
                     Data = TempData - Data
-                    Data = Data * 100D
+                    Data = Data * 100
                     TempData = Data / TempData
                     RelVLabel.Text = "△ -" & Str(Math.Round(TempData, 3))
                 Else
                     Data = Data - TempData
-                    Data = Data * 100D
+                    Data = Data * 100
                     TempData = Data / TempData
                     RelVLabel.Text = "△ " & Str(Math.Round(TempData, 3))
                 End If
@@ -442,7 +440,6 @@ Skip_One:
     ''' </summary>
     Sub Execute()
         Dim Count As Integer
-        Dim Response As Byte
         Dim Sum As Integer
         Dim Check As Byte
 
@@ -512,7 +509,7 @@ Skip_One:
         Data = PosV
         For i As Integer = 0 To 4
             Result = Math.Truncate(Data)
-            FloatFlag = Not (Data <> Result)
+            FloatFlag = (Data = Result)
             If FloatFlag = True Then
                 Digit = i
                 ' Setting the loop variable to its end value stops the search at the first whole
@@ -545,7 +542,7 @@ Skip_One:
         Data = NegV
         For i As Integer = 0 To 4
             Result = Math.Truncate(Data)
-            FloatFlag = Not (Data <> Result)
+            FloatFlag = (Data = Result)
             If FloatFlag = True Then
                 Digit = i
                 i = 4
