@@ -502,15 +502,15 @@ Skip_One:
         Dim Result As UInt32
         Dim Digit As Byte
         Dim Data As Double
-        Dim FloatFlag As Boolean
+        Dim WholeFlag As Boolean
         RangeChangeFlag = True
         NumberGroup.Enabled = False
         PosV = Val(PosValue.Text)
         Data = PosV
         For i As Integer = 0 To 4
             Result = Math.Truncate(Data)
-            FloatFlag = (Data = Result)
-            If FloatFlag = True Then
+            WholeFlag = (Data = Result)
+            If WholeFlag = True Then
                 Digit = i
                 ' Setting the loop variable to its end value stops the search at the first whole
                 ' number.
@@ -535,15 +535,15 @@ Skip_One:
         Dim Result As UInt32
         Dim Digit As Byte
         Dim Data As Double
-        Dim FloatFlag As Boolean
+        Dim WholeFlag As Boolean
         RangeChangeFlag = True
         NumberGroup.Enabled = False
         NegV = Val(NegValue.Text)
         Data = NegV
         For i As Integer = 0 To 4
             Result = Math.Truncate(Data)
-            FloatFlag = (Data = Result)
-            If FloatFlag = True Then
+            WholeFlag = (Data = Result)
+            If WholeFlag = True Then
                 Digit = i
                 i = 4
             Else
