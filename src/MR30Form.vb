@@ -911,9 +911,9 @@ Skip_One:
                     UserSFPos = UserSFPos + 1
                 End If
             End If
-            Dim String2 As Double
+            Dim ShownValue As Double
             Dim Pos3 As UInt32
-            String2 = StandV
+            ShownValue = StandV
             Pos3 = 1
 
             ' The display divides by ten once per digit after the point: StandV 1234 with
@@ -921,11 +921,11 @@ Skip_One:
             If UserSFPos > 0 Then
 
                 Do Until UserSFPos = Pos3
-                    String2 = String2 / 10
+                    ShownValue = ShownValue / 10
                     Pos3 = Pos3 + 1
                 Loop
             End If
-            SortRelValue.Text = Str(String2)
+            SortRelValue.Text = Str(ShownValue)
         ElseIf RelMode Then
             If RelV > 999 Then
                 RelV = 1
@@ -938,19 +938,19 @@ Skip_One:
                 End If
             End If
 
-            Dim String2 As Double
+            Dim ShownValue As Double
             Dim Pos3 As UInt32
-            String2 = RelV
+            ShownValue = RelV
             Pos3 = 1
 
             If UserRFPos > 0 Then
 
                 Do Until UserRFPos = Pos3
-                    String2 = String2 / 10
+                    ShownValue = ShownValue / 10
                     Pos3 = Pos3 + 1
                 Loop
             End If
-            SortRelValue.Text = Str(String2)
+            SortRelValue.Text = Str(ShownValue)
         End If
     End Sub
 
@@ -984,19 +984,19 @@ Skip_One:
                 End If
             End If
 
-            Dim String2 As Double
+            Dim ShownValue As Double
             Dim Pos3 As UInt32
-            String2 = StandV
+            ShownValue = StandV
             Pos3 = 1
 
             If UserSFPos > 0 Then
 
                 Do Until UserSFPos = Pos3
-                    String2 = String2 / 10
+                    ShownValue = ShownValue / 10
                     Pos3 = Pos3 + 1
                 Loop
             End If
-            SortRelValue.Text = Str(String2)
+            SortRelValue.Text = Str(ShownValue)
         ElseIf RelMode Then
             If RelV > 999 Then
                 RelV = 2
@@ -1008,19 +1008,19 @@ Skip_One:
                     UserRFPos = UserRFPos + 1
                 End If
             End If
-            Dim String2 As Double
+            Dim ShownValue As Double
             Dim Pos3 As UInt32
-            String2 = RelV
+            ShownValue = RelV
             Pos3 = 1
 
             If UserRFPos > 0 Then
 
                 Do Until UserRFPos = Pos3
-                    String2 = String2 / 10
+                    ShownValue = ShownValue / 10
                     Pos3 = Pos3 + 1
                 Loop
             End If
-            SortRelValue.Text = Str(String2)
+            SortRelValue.Text = Str(ShownValue)
         End If
     End Sub
 
@@ -1051,19 +1051,19 @@ Skip_One:
                     UserSFPos = UserSFPos + 1
                 End If
             End If
-            Dim String2 As Double
+            Dim ShownValue As Double
             Dim Pos3 As UInt32
-            String2 = StandV
+            ShownValue = StandV
             Pos3 = 1
 
             If UserSFPos > 0 Then
 
                 Do Until UserSFPos = Pos3
-                    String2 = String2 / 10
+                    ShownValue = ShownValue / 10
                     Pos3 = Pos3 + 1
                 Loop
             End If
-            SortRelValue.Text = Str(String2)
+            SortRelValue.Text = Str(ShownValue)
         ElseIf RelMode Then
             If RelV > 999 Then
                 RelV = 3
@@ -1075,19 +1075,19 @@ Skip_One:
                     UserRFPos = UserRFPos + 1
                 End If
             End If
-            Dim String2 As Double
+            Dim ShownValue As Double
             Dim Pos3 As UInt32
-            String2 = RelV
+            ShownValue = RelV
             Pos3 = 1
 
             If UserRFPos > 0 Then
 
                 Do Until UserRFPos = Pos3
-                    String2 = String2 / 10
+                    ShownValue = ShownValue / 10
                     Pos3 = Pos3 + 1
                 Loop
             End If
-            SortRelValue.Text = Str(String2)
+            SortRelValue.Text = Str(ShownValue)
         End If
     End Sub
 
@@ -1119,19 +1119,19 @@ Skip_One:
                     UserSFPos = UserSFPos + 1
                 End If
             End If
-            Dim String2 As Double
+            Dim ShownValue As Double
             Dim Pos3 As UInt32
-            String2 = StandV
+            ShownValue = StandV
             Pos3 = 1
 
             If UserSFPos > 0 Then
 
                 Do Until UserSFPos = Pos3
-                    String2 = String2 / 10
+                    ShownValue = ShownValue / 10
                     Pos3 = Pos3 + 1
                 Loop
             End If
-            SortRelValue.Text = Str(String2)
+            SortRelValue.Text = Str(ShownValue)
         ElseIf RelMode Then
             If RelV > 999 Then
                 RelV = 4
@@ -1143,19 +1143,19 @@ Skip_One:
                     UserRFPos = UserRFPos + 1
                 End If
             End If
-            Dim String2 As Double
+            Dim ShownValue As Double
             Dim Pos3 As UInt32
-            String2 = RelV
+            ShownValue = RelV
             Pos3 = 1
 
             If UserRFPos > 0 Then
 
                 Do Until UserRFPos = Pos3
-                    String2 = String2 / 10
+                    ShownValue = ShownValue / 10
                     Pos3 = Pos3 + 1
                 Loop
             End If
-            SortRelValue.Text = Str(String2)
+            SortRelValue.Text = Str(ShownValue)
         End If
     End Sub
 
@@ -1187,19 +1187,19 @@ Skip_One:
                     UserSFPos = UserSFPos + 1
                 End If
             End If
-            Dim String2 As Double
+            Dim ShownValue As Double
             Dim Pos3 As UInt32
-            String2 = StandV
+            ShownValue = StandV
             Pos3 = 1
 
             If UserSFPos > 0 Then
 
                 Do Until UserSFPos = Pos3
-                    String2 = String2 / 10
+                    ShownValue = ShownValue / 10
                     Pos3 = Pos3 + 1
                 Loop
             End If
-            SortRelValue.Text = Str(String2)
+            SortRelValue.Text = Str(ShownValue)
         ElseIf RelMode Then
             If RelV > 999 Then
                 RelV = 5
@@ -1211,19 +1211,19 @@ Skip_One:
                     UserRFPos = UserRFPos + 1
                 End If
             End If
-            Dim String2 As Double
+            Dim ShownValue As Double
             Dim Pos3 As UInt32
-            String2 = RelV
+            ShownValue = RelV
             Pos3 = 1
 
             If UserRFPos > 0 Then
 
                 Do Until UserRFPos = Pos3
-                    String2 = String2 / 10
+                    ShownValue = ShownValue / 10
                     Pos3 = Pos3 + 1
                 Loop
             End If
-            SortRelValue.Text = Str(String2)
+            SortRelValue.Text = Str(ShownValue)
         End If
     End Sub
 
@@ -1255,19 +1255,19 @@ Skip_One:
                     UserSFPos = UserSFPos + 1
                 End If
             End If
-            Dim String2 As Double
+            Dim ShownValue As Double
             Dim Pos3 As UInt32
-            String2 = StandV
+            ShownValue = StandV
             Pos3 = 1
 
             If UserSFPos > 0 Then
 
                 Do Until UserSFPos = Pos3
-                    String2 = String2 / 10
+                    ShownValue = ShownValue / 10
                     Pos3 = Pos3 + 1
                 Loop
             End If
-            SortRelValue.Text = Str(String2)
+            SortRelValue.Text = Str(ShownValue)
         ElseIf RelMode Then
             If RelV > 999 Then
                 RelV = 6
@@ -1279,19 +1279,19 @@ Skip_One:
                     UserRFPos = UserRFPos + 1
                 End If
             End If
-            Dim String2 As Double
+            Dim ShownValue As Double
             Dim Pos3 As UInt32
-            String2 = RelV
+            ShownValue = RelV
             Pos3 = 1
 
             If UserRFPos > 0 Then
 
                 Do Until UserRFPos = Pos3
-                    String2 = String2 / 10
+                    ShownValue = ShownValue / 10
                     Pos3 = Pos3 + 1
                 Loop
             End If
-            SortRelValue.Text = Str(String2)
+            SortRelValue.Text = Str(ShownValue)
         End If
     End Sub
 
@@ -1323,19 +1323,19 @@ Skip_One:
                     UserSFPos = UserSFPos + 1
                 End If
             End If
-            Dim String2 As Double
+            Dim ShownValue As Double
             Dim Pos3 As UInt32
-            String2 = StandV
+            ShownValue = StandV
             Pos3 = 1
 
             If UserSFPos > 0 Then
 
                 Do Until UserSFPos = Pos3
-                    String2 = String2 / 10
+                    ShownValue = ShownValue / 10
                     Pos3 = Pos3 + 1
                 Loop
             End If
-            SortRelValue.Text = Str(String2)
+            SortRelValue.Text = Str(ShownValue)
         ElseIf RelMode Then
             If RelV > 999 Then
                 RelV = 7
@@ -1347,19 +1347,19 @@ Skip_One:
                     UserRFPos = UserRFPos + 1
                 End If
             End If
-            Dim String2 As Double
+            Dim ShownValue As Double
             Dim Pos3 As UInt32
-            String2 = RelV
+            ShownValue = RelV
             Pos3 = 1
 
             If UserRFPos > 0 Then
 
                 Do Until UserRFPos = Pos3
-                    String2 = String2 / 10
+                    ShownValue = ShownValue / 10
                     Pos3 = Pos3 + 1
                 Loop
             End If
-            SortRelValue.Text = Str(String2)
+            SortRelValue.Text = Str(ShownValue)
         End If
     End Sub
 
@@ -1391,19 +1391,19 @@ Skip_One:
                     UserSFPos = UserSFPos + 1
                 End If
             End If
-            Dim String2 As Double
+            Dim ShownValue As Double
             Dim Pos3 As UInt32
-            String2 = StandV
+            ShownValue = StandV
             Pos3 = 1
 
             If UserSFPos > 0 Then
 
                 Do Until UserSFPos = Pos3
-                    String2 = String2 / 10
+                    ShownValue = ShownValue / 10
                     Pos3 = Pos3 + 1
                 Loop
             End If
-            SortRelValue.Text = Str(String2)
+            SortRelValue.Text = Str(ShownValue)
         ElseIf RelMode Then
             If RelV > 999 Then
                 RelV = 8
@@ -1415,19 +1415,19 @@ Skip_One:
                     UserRFPos = UserRFPos + 1
                 End If
             End If
-            Dim String2 As Double
+            Dim ShownValue As Double
             Dim Pos3 As UInt32
-            String2 = RelV
+            ShownValue = RelV
             Pos3 = 1
 
             If UserRFPos > 0 Then
 
                 Do Until UserRFPos = Pos3
-                    String2 = String2 / 10
+                    ShownValue = ShownValue / 10
                     Pos3 = Pos3 + 1
                 Loop
             End If
-            SortRelValue.Text = Str(String2)
+            SortRelValue.Text = Str(ShownValue)
         End If
     End Sub
 
@@ -1460,19 +1460,19 @@ Skip_One:
                 End If
 
             End If
-            Dim String2 As Double
+            Dim ShownValue As Double
             Dim Pos3 As UInt32
-            String2 = StandV
+            ShownValue = StandV
             Pos3 = 1
 
             If UserSFPos > 0 Then
 
                 Do Until UserSFPos = Pos3
-                    String2 = String2 / 10
+                    ShownValue = ShownValue / 10
                     Pos3 = Pos3 + 1
                 Loop
             End If
-            SortRelValue.Text = Str(String2)
+            SortRelValue.Text = Str(ShownValue)
         ElseIf RelMode Then
             If RelV > 999 Then
                 RelV = 9
@@ -1485,19 +1485,19 @@ Skip_One:
                 End If
 
             End If
-            Dim String2 As Double
+            Dim ShownValue As Double
             Dim Pos3 As UInt32
-            String2 = RelV
+            ShownValue = RelV
             Pos3 = 1
 
             If UserRFPos > 0 Then
 
                 Do Until UserRFPos = Pos3
-                    String2 = String2 / 10
+                    ShownValue = ShownValue / 10
                     Pos3 = Pos3 + 1
                 Loop
             End If
-            SortRelValue.Text = Str(String2)
+            SortRelValue.Text = Str(ShownValue)
         End If
     End Sub
 
@@ -1527,19 +1527,19 @@ Skip_One:
                     UserSFPos = UserSFPos + 1
                 End If
             End If
-            Dim String2 As Double
+            Dim ShownValue As Double
             Dim Pos3 As UInt32
-            String2 = StandV
+            ShownValue = StandV
             Pos3 = 1
 
             If UserSFPos > 0 Then
 
                 Do Until UserSFPos = Pos3
-                    String2 = String2 / 10
+                    ShownValue = ShownValue / 10
                     Pos3 = Pos3 + 1
                 Loop
             End If
-            SortRelValue.Text = Str(String2)
+            SortRelValue.Text = Str(ShownValue)
         ElseIf RelMode Then
             If RelV > 999 Then
                 RelV = 0
@@ -1550,19 +1550,19 @@ Skip_One:
                     UserRFPos = UserRFPos + 1
                 End If
             End If
-            Dim String2 As Double
+            Dim ShownValue As Double
             Dim Pos3 As UInt32
-            String2 = RelV
+            ShownValue = RelV
             Pos3 = 1
 
             If UserRFPos > 0 Then
 
                 Do Until UserRFPos = Pos3
-                    String2 = String2 / 10
+                    ShownValue = ShownValue / 10
                     Pos3 = Pos3 + 1
                 Loop
             End If
-            SortRelValue.Text = Str(String2)
+            SortRelValue.Text = Str(ShownValue)
         End If
     End Sub
 
